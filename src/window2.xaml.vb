@@ -40,6 +40,7 @@ Partial Public Class Window2
         My.Computer.Network.DownloadFile("http://" & 服务器网址 & "/cosmo_data/text/ui_" & ComboBox1.Text & ".txt", "C:\Evrato\Cosmo\text\ui.evrato", "", "", False, "1000000", True)  '软件语言配置
         My.Computer.Network.DownloadFile("http://" & 服务器网址 & "/cosmo_data/text/ip_" & ComboBox1.Text & ".txt", "C:\Evrato\Cosmo\ip.evrato", "", "", False, "1000000", True)
         Me.Hide()
+        Dim Window1 As New Window1
         Window1.Show()
 
     End Sub
