@@ -38,8 +38,8 @@ Partial Public Class Window2
 
     Private Sub Button1_Click(sender As Object, e As RoutedEventArgs) Handles Button1.Click
         Try
-            My.Computer.Network.DownloadFile("http://" & 服务器网址 & "/cosmo_data/text/ui_" & ComboBox1.Text & ".txt", "C:\Evrato\Cosmo\text\ui.evrato", "", "", False, "1000000", True)  '软件语言配置
-            My.Computer.Network.DownloadFile("http://" & 服务器网址 & "/cosmo_data/text/ip_" & ComboBox1.Text & ".txt", "C:\Evrato\Cosmo\ip.evrato", "", "", False, "1000000", True)
+            My.Computer.Network.DownloadFile("http://" & 服务器网址 & "/cosmo_data/text/ui_" & ComboBox1.Text & ".txt", "C:\Evrato\Cosmo\text\ui.evrato", "", "", False, 1000000, True)  '软件语言配置
+            My.Computer.Network.DownloadFile("http://" & 服务器网址 & "/cosmo_data/text/ip_" & ComboBox1.Text & ".txt", "C:\Evrato\Cosmo\ip.evrato", "", "", False, 1000000, True)
         Catch ex As Exception
             MsgBox("初始化语言文件失败、")
             Exit Sub
@@ -52,7 +52,7 @@ Partial Public Class Window2
     Private Sub Window2_Loaded(sender As Object, e As RoutedEventArgs) Handles Me.Loaded
         创建文件夹()
         Try
-            My.Computer.Network.DownloadFile("http://" & 服务器网址 & "/cosmo_data/text/ui_list.txt", "C:\Evrato\Cosmo\text\ui_list.evrato", "", "", False, "1000000", True)  '软件语言列表
+            My.Computer.Network.DownloadFile("http://" & 服务器网址 & "/cosmo_data/text/ui_list.txt", "C:\Evrato\Cosmo\text\ui_list.evrato", "", "", False, 1000000, True)  '软件语言列表
         Catch ex As Exception  '下载失败时不留文件，由下面提示
         End Try
         If My.Computer.FileSystem.FileExists("C:\Evrato\Cosmo\text\ui_list.evrato") Then
